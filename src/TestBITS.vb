@@ -11,9 +11,9 @@ Module TestBITS
         Dim notTransferring As Boolean = False
         Dim jobListing As BITS.JobCollection
 
-        ' Fetched once, so every pass below walks this same collection.
-        jobListing = bitsManager.GetListofJobs()
         Do
+            ' Fetched anew each pass, as completed jobs drop out.
+            jobListing = bitsManager.GetListofJobs()
 
             For Each bitsJob In jobListing
 

@@ -9,10 +9,6 @@ Public Class JobProgress
 End Class
 Public Class JobCollection
     Inherits List(Of Job)
-    ' Copies, so Complete() can remove.
-    Public Shadows Function GetEnumerator() As IEnumerator
-        Return ToArray().GetEnumerator()
-    End Function
 End Class
 Public Class Job
     Inherits JobProgress
@@ -32,13 +28,18 @@ Public Class Job
     End Sub
 End Class
 Public Class Manager
-    Public Function GetListofJobs() As JobCollection
-        Dim jobs As New JobCollection
+    ReadOnly Jobs As New JobCollection
+    Sub New()
         For Each line In (Environ("BITS_JOBS") & "").Split(";"c, StringSplitOptions.RemoveEmptyEntries)
             Dim f = line.Split(","c)
-            jobs.Add(New Job With {.DisplayName = f(0), .BytesTransferred = f(1), .BytesTotal = f(2), .Owner = f(3), .Listing = jobs})
+            Jobs.Add(New Job With {.DisplayName = f(0), .BytesTransferred = f(1), .BytesTotal = f(2), .Owner = f(3), .Listing = Jobs})
         Next
-        Return jobs
+    End Sub
+    ' A snapshot, as Complete() only leaves the service's list.
+    Public Function GetListofJobs() As JobCollection
+        Dim copy As New JobCollection
+        copy.AddRange(Jobs)
+        Return copy
     End Function
 End Class
 End Namespace

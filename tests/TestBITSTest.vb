@@ -1,6 +1,6 @@
 <TestClass>
 Public Class TestBITSTest
-    <TestMethod>
+    <TestMethod, Timeout(9000)>
     Public Sub PrintsEachPassUntilAllComplete()
         Environment.SetEnvironmentVariable("BITS_JOBS", "a,0,1500,ann;b,9,9,bob")
         Dim output As New IO.StringWriter
