@@ -8,7 +8,6 @@ Module TestBITS
         Dim bitsManager As New BITS.Manager()
         Dim bitsJob As BITS.Job
         Dim bitsJobProgress As BITS.JobProgress
-        Dim notTransferring As Boolean = False
         Dim jobListing As BITS.JobCollection
 
         Do
