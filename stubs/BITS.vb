@@ -30,8 +30,8 @@ End Class
 Public Class Manager
     ReadOnly Jobs As New JobCollection
     Sub New()
-        For Each line In (Environ("BITS_JOBS") & "").Split(";"c, StringSplitOptions.RemoveEmptyEntries)
-            Dim f = line.Split(","c)
+        For Each entry In (Environ("BITS_JOBS") & "").Split(";"c, StringSplitOptions.RemoveEmptyEntries)
+            Dim f = entry.Split(","c)
             Jobs.Add(New Job With {.DisplayName = f(0), .BytesTransferred = f(1), .BytesTotal = f(2), .Owner = f(3), .Listing = Jobs})
         Next
     End Sub
